@@ -7,8 +7,8 @@ Public Class ParentForm
                                   "(4) Click 'Add Child 2', and enter a name on the child dialog. " & vbCrLf & _
                                   "(5) Click 'OK'. " & vbCrLf & _
                                   "(6) Click 'Save On transaction' on the parent form to save all objects on a transaction." & vbCrLf & _
-                                  "Look at the data base and you will find that the parent has been saved three times. " & vbCrLf & _
-                                  "(7) Rerun with 'Save No transaction' and the saves correctly (1 row)."
+                                  "Look at the data base and you will find that the parent has been saved once. " & vbCrLf & _
+                                  "(7) Rerun with 'Save No transaction' and it saves the same (1 row)."
         ' Gives the name box, bound to p_Name, a new parent row to edit.
         Me.Parent1.Add()
     End Sub
@@ -31,8 +31,8 @@ Public Class ParentForm
     Private Sub btnSaveOnTransaction_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSaveOnTransaction.Click
         Try
             BusinessLayer.TransactionBegin()
-            ' Children are saved before the parent here, the reverse of the plain save; per the
-            ' instructions, this path stores the parent three times.
+            ' Children are saved before the parent here, the reverse of the plain save; the first
+            ' child's save stores the unsaved parent, so the parent is stored once.
             Me.Child1.Save(True)
             Me.Child2.Save(True)
             Me.Parent1.Save(True)
