@@ -34,18 +34,18 @@ Namespace Application
     End Class
 
     Public Class InitializingApplicationEventArgs
-        Public ReadOnly Forms As New List(Of Type)
+        Public ReadOnly Property Forms As New List(Of Type)
     End Class
 
     Public Class ShowGatewayEventArgs
-        Public ShowGatewayAfterMainFormClose As Boolean = True
+        Public Property ShowGatewayAfterMainFormClose As Boolean = True
     End Class
 
     Public Class ShowLoginAndInitFormEventArgs
     End Class
 
     Public Class UnhandledExceptionFoundEventArgs
-        Public ReadOnly Exception As Exception
+        Public ReadOnly Property Exception As Exception
 
         Public Sub New(ByVal ex As Exception)
             Exception = ex

@@ -312,10 +312,10 @@ Namespace Business
     Public MustInherit Class CheckFieldSecurityEventArgsBase
         Inherits EventArgs
 
-        Public ReadOnly Field As System.Enum
-        Public ReadOnly CustomField As String
-        Public ReadOnly PermissionKey As String
-        Public ReadOnly Permission As PermissionInfo
+        Public ReadOnly Property Field As System.Enum
+        Public ReadOnly Property CustomField As String
+        Public ReadOnly Property PermissionKey As String
+        Public ReadOnly Property Permission As PermissionInfo
 
         Protected Sub New(ByVal field As System.Enum, ByVal customField As String, ByVal permissionKey As String, ByVal perm As PermissionInfo)
             Me.Field = field

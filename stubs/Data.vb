@@ -11,9 +11,9 @@ Namespace Data
 
     Public NotInheritable Class ConnectionManager
 
-        Public Shared ApplicationKey As String
-        Public Shared ApplicationDefaultTitle As String
-        Public Shared ApplicationDefaultDescription As String
+        Public Shared Property ApplicationKey As String
+        Public Shared Property ApplicationDefaultTitle As String
+        Public Shared Property ApplicationDefaultDescription As String
 
         Private Shared ReadOnly _RequiredKeys As New List(Of String)
         Private Shared ReadOnly _Connections As New Dictionary(Of String, String)

@@ -19,8 +19,8 @@ End Namespace
 Namespace UI
 
     Public NotInheritable Class Localization
-        Public Shared MessageKeyType As MessageKeyDataType
-        Public Shared MessageLocaleID As Integer
+        Public Shared Property MessageKeyType As MessageKeyDataType
+        Public Shared Property MessageLocaleID As Integer
 
         ''' <summary>The locale of the current UI culture; no saved choice exists here.</summary>
         Public Shared Function GetActiveLanguage(ByVal applicationKey As String) As Integer
