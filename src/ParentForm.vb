@@ -40,7 +40,7 @@ Public Class ParentForm
         Catch ex As Exception
             ' Undoes everything since TransactionBegin, so a failed save leaves no partial rows.
             BusinessLayer.TransactionRollback()
-            Throw New ArgumentException(ex.Message & vbCrLf & ex.InnerException.Message)
+            Throw New ArgumentException(ex.Message & If(ex.InnerException Is Nothing, "", vbCrLf & ex.InnerException.Message))
         End Try
 
     End Sub

@@ -213,7 +213,7 @@ Namespace Business
 
         ''' <summary>Undoes the transaction's saves, and makes the rows stored on it unsaved again.</summary>
         Public Shared Sub TransactionRollback()
-            _Transaction.Rollback()
+            If _Transaction IsNot Nothing Then _Transaction.Rollback()
             For Each saved In _SavedOnTransaction
                 If saved.Value = DataRowState.Added Then saved.Key.SetAdded() Else saved.Key.SetModified()
             Next

@@ -108,6 +108,16 @@ Public Class ParentFormTests
         Assert.Equal("0", Query("SELECT (SELECT count(*) FROM Parent) + (SELECT count(*) FROM Child_1)"))
 
         Query("ALTER TABLE Hidden RENAME TO Child_2")
+        ' Another connection's write transaction keeps TransactionBegin out after the database's timeout; that failure has no inner exception.
+        Using writer As New SqliteConnection(ConfigurationManager.ConnectionStrings("TransactionTest").ConnectionString)
+            writer.Open()
+            Using command = writer.CreateCommand()
+                command.CommandText = "BEGIN IMMEDIATE"
+                command.ExecuteNonQuery()
+            End Using
+            failure = Assert.Throws(Of ArgumentException)(Sub() Click("btnSaveOnTransaction"))
+            Assert.Contains("database is locked", failure.Message)
+        End Using
         Click("btnSaveOnTransaction")
         Assert.Equal("Pat:Kid1:Kid2", Query(StoredRows))
     End Sub
