@@ -21,13 +21,13 @@ Public Class Child2
     'using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Dim _ReplaceWith1 As New Global.MicroFour.StrataFrame.Business.BusinessParentRelationship
-        With _ReplaceWith1
+        Dim tmpRelationship As New Global.MicroFour.StrataFrame.Business.BusinessParentRelationship
+        With tmpRelationship
             .ForeignKeyField = New String() {"c2_p_pk"}
             .ParentBusinessObjectType = "TransactionTest.Parent"
             .ParentPrimaryKeyField = New String() {"p_pk"}
         End With
-        Me.ParentRelationship = _ReplaceWith1
+        Me.ParentRelationship = tmpRelationship
 
     End Sub
 
@@ -93,12 +93,12 @@ Public Class Child2
     End Property
 
     Protected Overrides Function CreateTableSchema() As System.Data.DataColumn()
-        ' In VB, table(2) declares three elements, indices 0 to 2, one per column.
-        Dim table(2) As System.Data.DataColumn
-        table(0) = New System.Data.DataColumn("c2_pk", GetType(System.Int32))
-        table(1) = New System.Data.DataColumn("c2_p_pk", GetType(System.Int32))
-        table(2) = New System.Data.DataColumn("c2_Name", GetType(System.String))
-        Return table
+        ' In VB, tmpColumns(2) declares three elements, indices 0 to 2, one per column.
+        Dim tmpColumns(2) As System.Data.DataColumn
+        tmpColumns(0) = New System.Data.DataColumn("c2_pk", GetType(System.Int32))
+        tmpColumns(1) = New System.Data.DataColumn("c2_p_pk", GetType(System.Int32))
+        tmpColumns(2) = New System.Data.DataColumn("c2_Name", GetType(System.String))
+        Return tmpColumns
     End Function
 
 
