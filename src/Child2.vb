@@ -475,8 +475,8 @@ Public Class Child2
     ''' </summary>
     Private Sub AddHandlers()
 
-        AddHandler Me.CheckRulesOnCurrentRow, New Global.MicroFour.StrataFrame.Business.BusinessLayer.CheckRulesOnCurrentRowEventHandler(AddressOf Me.Child2_CheckRulesOnCurrentRow)
-        AddHandler Me.SetDefaultValues, New Global.MicroFour.StrataFrame.Business.BusinessLayer.SetDefaultValuesEventHandler(AddressOf Me.Child2_SetDefaultValues)
+        AddHandler Me.CheckRulesOnCurrentRow, AddressOf Me.Child2_CheckRulesOnCurrentRow
+        AddHandler Me.SetDefaultValues, AddressOf Me.Child2_SetDefaultValues
 
     End Sub
 
