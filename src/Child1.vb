@@ -347,11 +347,11 @@ Public Class Child1
 
         _FieldNativeDbTypes = New System.Collections.Generic.Dictionary(Of String, Integer)(3)
 
-        _FieldNativeDbTypes.Add("c1_pk", 8)
+        _FieldNativeDbTypes.Add("c1_pk", System.Data.SqlDbType.Int)
 
-        _FieldNativeDbTypes.Add("c1_p_pk", 8)
+        _FieldNativeDbTypes.Add("c1_p_pk", System.Data.SqlDbType.Int)
 
-        _FieldNativeDbTypes.Add("c1_Name", 22)
+        _FieldNativeDbTypes.Add("c1_Name", System.Data.SqlDbType.VarChar)
 
         ' No keys are added, so this dictionary stays empty and no field carries a permission key.
         _FieldPermissionKeys = New System.Collections.Generic.Dictionary(Of String, String)(3)

@@ -327,9 +327,9 @@ Public Class Child2
         _FieldLengths.Add("c2_Name", 50)
 
         _FieldNativeDbTypes = New Global.System.Collections.Generic.Dictionary(Of String, Integer)(3)
-        _FieldNativeDbTypes.Add("c2_pk", 8)
-        _FieldNativeDbTypes.Add("c2_p_pk", 8)
-        _FieldNativeDbTypes.Add("c2_Name", 22)
+        _FieldNativeDbTypes.Add("c2_pk", Global.System.Data.SqlDbType.Int)
+        _FieldNativeDbTypes.Add("c2_p_pk", Global.System.Data.SqlDbType.Int)
+        _FieldNativeDbTypes.Add("c2_Name", Global.System.Data.SqlDbType.VarChar)
 
         _FieldPermissionKeys = New Global.System.Collections.Generic.Dictionary(Of String, String)(3)
     End Sub

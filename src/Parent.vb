@@ -230,9 +230,9 @@ Public Class Parent
 
         _FieldNativeDbTypes = New System.Collections.Generic.Dictionary(Of String, Integer)(2)
 
-        _FieldNativeDbTypes.Add("p_pk", 8)
+        _FieldNativeDbTypes.Add("p_pk", System.Data.SqlDbType.Int)
 
-        _FieldNativeDbTypes.Add("p_Name", 22)
+        _FieldNativeDbTypes.Add("p_Name", System.Data.SqlDbType.VarChar)
 
         _FieldPermissionKeys = New System.Collections.Generic.Dictionary(Of String, String)(2)
 
